@@ -64,7 +64,6 @@ Public Class Form1
         lblWinLastStartTime.Text = sWinLastStartTime
         Me.WindowState = FormWindowState.Normal
         Me.Visible = True
-        ShowInTaskbar = True
     End Sub
 
     ''' <summary>
@@ -110,8 +109,8 @@ Public Class Form1
             aboutBox.RegistrationID = sRegistrationID
         End If
 
-        ' sAppPath always ends with a backslash (see Form1_Load), so plain concatenation gives a
-        ' valid path.
+        ' sAppPath always ends with a directory separator (see Form1_Load), so plain concatenation
+        ' gives a valid path.
         Dim sImageFilename As String = sAppPath & "WinUpTime.bmp"
         If File.Exists(sImageFilename) Then
             aboutBox.ProductLogo = New Bitmap(sImageFilename)
@@ -260,9 +259,10 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         sAppPath = Application.StartupPath
-        ' Ensures exactly one trailing backslash so file names can be appended directly.
-        If Not sAppPath.EndsWith("\") Then
-            sAppPath &= "\"
+        ' Ensures exactly one trailing directory separator ("\" on Windows) so file names can be
+        ' appended directly.
+        If Not sAppPath.EndsWith(Path.DirectorySeparatorChar) Then
+            sAppPath &= Path.DirectorySeparatorChar
         End If
 
         '*****************************************************************
@@ -280,7 +280,7 @@ Public Class Form1
         ' >1 because this process will be in the array
         If proc.Length > 1 Then
             ' one already running so quit this new one
-            Application.Exit()
+            End
         End If
         '*****************************************************************
 
@@ -290,16 +290,16 @@ Public Class Form1
         GetLastStartTime()
 
 
-        NotifyIcon1.Visible = True
-        NotifyIcon1.Text = sSysTimeUp
-        NotifyIcon1.ContextMenu = ContextMenu1
-
         ' get the system up time
         Dim up_time_dotnet As Timespan = GetSystemUpTime()
         ' Uses the TimeSpan parts, not the Total values, so hours stay 0-23 and minutes and
         ' seconds stay 0-59.
         sSysTimeUp = String.Format(sTime, up_time_dotnet.Days, up_time_dotnet.Hours, _
             up_time_dotnet.Minutes, up_time_dotnet.Seconds)
+
+        NotifyIcon1.Visible = True
+        NotifyIcon1.Text = sSysTimeUp
+        NotifyIcon1.ContextMenu = ContextMenu1
 
         ShowWindow()
     End Sub
@@ -349,7 +349,6 @@ Public Class Form1
     Private Sub HideMe()
         Timer1.Enabled = False
         Visible = False
-        ShowInTaskbar = False
         Me.Hide()
     End Sub
 
@@ -396,7 +395,7 @@ Public Class Form1
                 MsgBox("Your evaluation period has expired.", vbOKOnly + vbCritical, "Evaluation Period Expired")
                 MsgBox("This application will shut down.", vbOKOnly + vbCritical, "Evaluation Period Expired")
                 gobjAppSentinel = Nothing
-                Close()
+                End
             Case cregEvaluating
                 ' An empty DaysLeft or RunsLeft is left out of the message. When both are present
                 ' they are joined by a newline.
@@ -412,7 +411,7 @@ Public Class Form1
             Case cregError
                 MsgBox(strError, vbOKOnly + vbCritical, "Error Verifying Registration")
                 gobjAppSentinel = Nothing
-                Close()
+                End
             Case cregRegistered
         End Select
 

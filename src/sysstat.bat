@@ -1,0 +1,1 @@
+net statistics workstation > c:\sysstat.txt
