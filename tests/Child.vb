@@ -87,6 +87,7 @@ Module Child
                 Show(form)
                 form.Close()
                 Show(form)
+                Wait(1000)
             Case "about"
                 TrayItem(form, "&About").PerformClick()
             Case "browser"
