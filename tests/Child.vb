@@ -1,19 +1,18 @@
 ''' <summary>
-''' The program as a test's child process: Form1.Main runs here as it does in WinUpTime.exe, with
-''' a timer that prints each modal dialog (caption, message, labels) and answers it, and with the
-''' scenario that args(0) names. The test reads what it printed and how it ended.
+''' The program as a test's child process: Form1.Main runs here as in WinUpTime.exe, with a timer
+''' that prints each dialog (caption, message, texts) and closes it, and the scenario that args(0)
+''' names, run once the window shows. The test reads what it printed and how it ended.
 ''' </summary>
 Module Child
 
     Private sScenario As String
     Private bStarted As Boolean
     Private answered As New List(Of Form)
+    Private Const cFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
     <STAThread()> Public Sub Main(ByVal args() As String)
         sScenario = args(0)
-        Dim sStart As String = Nothing
-        If sScenario = "expired" Then sStart = Date.Now.AddDays(-31).ToString("o")
-        If sScenario = "unreadable" Then sStart = "not a date"
+        Dim sStart As String = If(sScenario = "expired", Date.Now.AddDays(-31).ToString("o"), If(sScenario = "unreadable", "?", Nothing))
         If sStart IsNot Nothing Then
             Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ZALDEMEX\WindowsUpTime110").SetValue("StartDate", sStart)
         End If
@@ -32,7 +31,7 @@ Module Child
                 End If
             ElseIf f.Visible AndAlso Not answered.Contains(f) Then
                 answered.Add(f)
-                Dim message = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Dim message = f.GetType().GetField("msgbox_text", cFlags)
                 Console.WriteLine("dialog: " & f.Text & If(message Is Nothing, "", ": " & CStr(message.GetValue(f))))
                 For Each c As Control In f.Controls
                     If TypeOf c Is Label OrElse TypeOf c Is TextBox Then Console.WriteLine("  text: " & c.Text)
@@ -48,13 +47,12 @@ Module Child
     End Sub
 
     ''' <summary>
-    ''' Takes a tray menu item as the user finds it: after the menu's Popup has built it.
+    ''' Clicks a tray menu item as the user finds it: after the menu's Popup has built it.
     ''' </summary>
-    Private Function TrayItem(ByVal form As Form1, ByVal sText As String) As MenuItem
-        form.ContextMenu1.GetType().GetMethod("OnPopup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(form.ContextMenu1, New Object() {EventArgs.Empty})
-        Return form.ContextMenu1.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = sText)
-    End Function
+    Private Sub ClickTrayItem(ByVal form As Form1, ByVal sText As String)
+        form.ContextMenu1.GetType().GetMethod("OnPopup", cFlags).Invoke(form.ContextMenu1, {EventArgs.Empty})
+        form.ContextMenu1.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = sText).PerformClick()
+    End Sub
 
     Private Sub Wait(ByVal ms As Integer)
         Dim dEnd As Date = Date.Now.AddMilliseconds(ms)
@@ -64,69 +62,62 @@ Module Child
         End While
     End Sub
 
-    Private Sub Show(ByVal form As Form1)
-        Console.WriteLine("shown: " & form.Visible & " timer: " & form.Timer1.Enabled)
-    End Sub
-
     Private Sub RunScenario(ByVal form As Form1)
-        Console.WriteLine("label: " & form.lblSysUpTime.Text)
-        Console.WriteLine("tooltip: " & form.NotifyIcon1.Text)
+        Dim print = Sub() Console.WriteLine("label: " & form.lblSysUpTime.Text & vbLf & "tooltip: " & form.NotifyIcon1.Text)
+        Dim printShown = Sub() Console.WriteLine("shown: " & form.Visible & " timer: " & form.Timer1.Enabled)
+        print()
         Select Case sScenario
             Case "start"
                 Console.WriteLine("start: " & form.lblWinLastStartTime.Text)
             Case "current"
                 Wait(1500)
-                Console.WriteLine("label: " & form.lblSysUpTime.Text)
-                form.NotifyIcon1.GetType().GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                    .Invoke(form.NotifyIcon1, New Object() {New MouseEventArgs(MouseButtons.None, 0, 0, 0, 0)})
-                Console.WriteLine("tooltip: " & form.NotifyIcon1.Text)
+                form.NotifyIcon1.GetType().GetMethod("OnMouseMove", cFlags).Invoke(form.NotifyIcon1, {New MouseEventArgs(MouseButtons.None, 0, 0, 0, 0)})
+                print()
             Case "hide"
                 form.btnOK.PerformClick()
-                Show(form)
-                TrayItem(form, "More Info").PerformClick()
-                Show(form)
+                printShown()
+                ClickTrayItem(form, "More Info")
+                printShown()
                 form.Close()
-                Show(form)
+                printShown()
                 Wait(1000)
             Case "about"
-                TrayItem(form, "&About").PerformClick()
+                ClickTrayItem(form, "&About")
             Case "browser"
-                TrayItem(form, "&Purchase...").PerformClick()
-                TrayItem(form, "&Software Registration...").PerformClick()
+                ClickTrayItem(form, "&Purchase...")
+                ClickTrayItem(form, "&Software Registration...")
                 Wait(1000)
             Case "register", "register-order"
-                TrayItem(form, "&Register...").PerformClick()
+                ClickTrayItem(form, "&Register...")
             Case "exit"
-                TrayItem(form, "Exit").PerformClick()
+                ClickTrayItem(form, "Exit")
                 Console.WriteLine("still running")
         End Select
         Environment.Exit(0)
     End Sub
 
-    Private Sub ClickRegister(ByVal dialog As Register)
-        dialog.btnRegister.PerformClick()
-        Console.WriteLine("focus: " & dialog.ActiveControl.Name)
-    End Sub
-
     ''' <summary>
-    ''' Register refuses a registration ID; register-order checks which refusal comes first.
-    ''' Cancel ends both.
+    ''' register: How To, then an ID refused. register-order: a wrong evaluation and machine ID, a
+    ''' wrong machine ID, then an empty registration ID. Cancel ends both.
     ''' </summary>
     Private Sub DriveRegister(ByVal dialog As Register)
-        Dim sEvaluationID As String = dialog.txtEvaluationID.Text
-        Dim sMachineID As String = dialog.txtMachineID.Text
+        Dim ids() As String = {dialog.txtEvaluationID.Text, dialog.txtMachineID.Text}
+        Dim register = Sub()
+                           dialog.btnRegister.PerformClick()
+                           Console.WriteLine("focus: " & dialog.ActiveControl.Name)
+                       End Sub
         If sScenario = "register" Then
             dialog.btnHowTo.PerformClick()
             dialog.txtRID.Text = "WUT-0000-0000"
-            ClickRegister(dialog)
+            register()
         Else
             dialog.txtEvaluationID.Text = "wrong"
             dialog.txtMachineID.Text = "wrong"
-            ClickRegister(dialog)
-            dialog.txtEvaluationID.Text = sEvaluationID
-            ClickRegister(dialog)
-            dialog.txtMachineID.Text = sMachineID
-            ClickRegister(dialog)
+            register()
+            dialog.txtEvaluationID.Text = ids(0)
+            register()
+            dialog.txtMachineID.Text = ids(1)
+            register()
         End If
         dialog.btnQuit.PerformClick()
         Console.WriteLine("still running")

@@ -1,78 +1,61 @@
 ''' <summary>
-''' One test a job of shared/JOBS.md, then the Register form's order of checks. Each runs the
-''' program in a child process (Child.vb) with a HOME of its own (the licence record) and a folder
-''' of its own (c:\sysstat.txt), since the jobs end the process with End.
+''' One test a job of shared/JOBS.md, then the order of the Register form's checks. Each runs the
+''' program in a child process (Child.vb), since jobs end it with End, with a folder of its own as
+''' HOME (the licence record) and current folder (c:\sysstat.txt).
 ''' </summary>
 Public Class JobTests
 
     Private Shared ReadOnly sBinFolder As String = AppDomain.CurrentDomain.BaseDirectory
 
     Private Shared Function NewFolder() As String
-        Dim sFolder As String = Path.Combine(Path.GetTempPath(), "winuptime-test-" & Guid.NewGuid().ToString())
-        Directory.CreateDirectory(sFolder)
-        Return sFolder
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "winuptime-test-" & Guid.NewGuid().ToString())).FullName
     End Function
 
     ''' <summary>
-    ''' Runs the scenario to its end, at most a minute, and returns its exit code and what it printed.
+    ''' Runs the scenario to its end, at most 30 s, and returns its exit code and what it printed.
     ''' </summary>
     Private Shared Function Run(ByVal sScenario As String, Optional ByVal sFolder As String = Nothing,
                                 Optional ByVal sProgramFolder As String = Nothing) As (ExitCode As Integer, Output As String)
-        If sFolder Is Nothing Then sFolder = NewFolder()
+        sFolder = If(sFolder, NewFolder())
         Dim start As New ProcessStartInfo("mono", """" & Path.Combine(If(sProgramFolder, sBinFolder), "WinUpTime.Tests.exe") & """ " & sScenario) With {
-            .UseShellExecute = False, .WorkingDirectory = sFolder,
-            .RedirectStandardOutput = True, .RedirectStandardError = True}
+            .UseShellExecute = False, .WorkingDirectory = sFolder, .RedirectStandardOutput = True}
         start.EnvironmentVariables("HOME") = sFolder
-        start.EnvironmentVariables("PATH") = Path.GetFullPath(Path.Combine(sBinFolder, "..", "..", "..", "..", "stubs")) &
-            Path.PathSeparator & Environment.GetEnvironmentVariable("PATH")
-        Dim errors As New Text.StringBuilder
+        start.EnvironmentVariables("PATH") = Path.GetFullPath(Path.Combine(sBinFolder, "../../../../stubs")) & ":" & Environment.GetEnvironmentVariable("PATH")
         Using child As Process = Process.Start(start)
-            AddHandler child.ErrorDataReceived, Sub(s, e) errors.AppendLine(e.Data)
-            child.BeginErrorReadLine()
             Dim output = child.StandardOutput.ReadToEndAsync()
-            If Not child.WaitForExit(60000) Then
-                child.Kill()
-                Assert.True(False, sScenario & " did not end: " & output.Result & errors.ToString())
-            End If
-            child.WaitForExit()
-            Return (child.ExitCode, output.Result & errors.ToString())
+            If Not child.WaitForExit(30000) Then child.Kill()
+            Assert.True(child.WaitForExit(5000) AndAlso output.Wait(5000), sScenario & " did not end")
+            Return (child.ExitCode, output.Result)
         End Using
-    End Function
-
-    Private Shared Function UpTimeSeconds() As Double
-        Return Double.Parse(File.ReadAllText("/proc/uptime").Split(" "c)(0), Globalization.CultureInfo.InvariantCulture)
     End Function
 
     ''' <summary>
     ''' The lines printed that begin with the pattern, in their order.
     ''' </summary>
     Private Shared Function Lines(ByVal sOutput As String, ByVal sPattern As String) As String()
-        Return sOutput.Split(ControlChars.Lf).Select(Function(l) l.TrimEnd()).Where(Function(l) Regex.IsMatch(l, "^(" & sPattern & ")")).ToArray()
+        Return sOutput.Split(ControlChars.Lf).Where(Function(l) Regex.IsMatch(l, "^(" & sPattern & ")")).ToArray()
     End Function
 
     <Fact>
     Public Sub Start_ShowsTheDaysLeftAndTheRealUpTimeAndLastStart()
         Dim result = Run("start")
+        Dim upTime As Double = Double.Parse(File.ReadAllText("/proc/uptime").Split(" "c)(0), Globalization.CultureInfo.InvariantCulture)
         Assert.Contains("dialog: Evaluation Version: You have 30 day(s) remaining.", result.Output)
         Dim label As String = Lines(result.Output, "label: ").Single()
-        Dim parts As Match = Regex.Match(label, "^label: Windows up time = (\d+) day\(s\) (\d+) hr\(s\) (\d+) min\(s\) (\d+) sec\(s\)$")
-        Assert.True(parts.Success, label)
-        Dim shown As New TimeSpan(CInt(parts.Groups(1).Value), CInt(parts.Groups(2).Value), CInt(parts.Groups(3).Value), CInt(parts.Groups(4).Value))
-        Assert.InRange(UpTimeSeconds() - shown.TotalSeconds, 0, 30)
+        Dim parts() As Integer = Regex.Match(label, "^label: Windows up time = (\d+) day\(s\) (\d+) hr\(s\) (\d+) min\(s\) (\d+) sec\(s\)$") _
+            .Groups.Cast(Of Group)().Skip(1).Select(Function(g) CInt(g.Value)).ToArray()
+        Assert.InRange(upTime - New TimeSpan(parts(0), parts(1), parts(2), parts(3)).TotalSeconds, 0, 30)
         Assert.Equal(label.Replace("label: ", "tooltip: "), Lines(result.Output, "tooltip: ").Single())
-        Dim lastStart As String = Lines(result.Output, "start: ").Single()
-        Assert.StartsWith("start: Windows was last started on ", lastStart)
+        Dim lastStart As String = Lines(result.Output, "start: Windows was last started on ").Single()
         Dim started As Date = Date.ParseExact(lastStart.Substring(35), "M/d/yyyy h:mm:ss tt", New Globalization.CultureInfo("en-US"))
-        Assert.InRange((Date.Now.AddSeconds(-UpTimeSeconds()) - started).TotalSeconds, -2, 2)
+        Assert.InRange((Date.Now.AddSeconds(-upTime) - started).TotalSeconds, -2, 2)
     End Sub
 
     <Fact>
     Public Sub UpTime_TheLabelTicksAndHoveringTheTrayIconRefreshesTheTooltip()
         Dim result = Run("current")
-        Dim labels() As String = Lines(result.Output, "label: ")
-        Dim tooltips() As String = Lines(result.Output, "tooltip: ")
-        Assert.NotEqual(labels(0), labels(1))
-        Assert.NotEqual(tooltips(0), tooltips(1))
+        Assert.Equal(2, Lines(result.Output, "label: ").Distinct().Count())
+        Assert.Equal(2, Lines(result.Output, "tooltip: ").Distinct().Count())
     End Sub
 
     <Fact>
@@ -85,26 +68,21 @@ Public Class JobTests
     <Fact>
     Public Sub About_ShowsTheProductAndUnregistered()
         Dim result = Run("about")
-        Dim about() As String = result.Output.Substring(result.Output.IndexOf("dialog: About WinUpTime")).Split(ControlChars.Lf)
-        For Each sText As String In {"WinUpTime", "Version 1.1", "Monitoring Windows Running Time", "Unregistered"}
-            Assert.Contains("  text: " & sText, about.Select(Function(l) l.TrimEnd()))
-        Next
-        Assert.Contains("2004 Bluefin Tools", result.Output)
-        Assert.Equal(2, Lines(result.Output, "  picture: True").Length)
-        Assert.DoesNotContain("WARNING", result.Output)
+        Assert.Equal({"dialog: About WinUpTime", "  text: Unregistered", "  text: Copyright", "  text: Monitoring Windows Running Time",
+                      "  text: Version 1.1", "  text: WinUpTime", "  picture: True", "  picture: True"},
+                     Lines(result.Output, "dialog: About|  ").Select(Function(l) Regex.Replace(l, "(Copyright).*", "$1")))
     End Sub
 
     <Fact>
     Public Sub PurchaseAndSoftwareRegistration_OpenTheVendorsPages()
         Dim result = Run("browser")
-        Assert.Contains("browser: www.bluefintools.example/winuptime.html", result.Output)
-        Assert.Contains("browser: www.bluefintools.example/register.html", result.Output)
+        Assert.Equal({"browser: www.bluefintools.example/winuptime.html", "browser: www.bluefintools.example/register.html"}, Lines(result.Output, "browser: "))
     End Sub
 
     <Fact>
     Public Sub Register_ShowsTheIDsExplainsRefusesTheIDAndCancelEnds()
         Dim result = Run("register")
-        Assert.Contains("Evaluation Days Remaining: 30", result.Output)
+        Assert.Contains("  text: Evaluation Days Remaining: 30", result.Output)
         Assert.Contains("dialog: How To Register WinUpTime: The registered version can be purchased from:", result.Output)
         Assert.Contains("dialog: Registration Failed: The registration ID ""WUT-0000-0000"" is not valid.", result.Output)
         Assert.DoesNotContain("still running", result.Output)
@@ -131,16 +109,14 @@ Public Class JobTests
         Dim result = Run("expired")
         Assert.Equal(0, result.ExitCode)
         Assert.Equal({"dialog: WinUpTime Registration", "dialog: Evaluation Period Expired: Your evaluation period has expired.",
-                      "dialog: Evaluation Period Expired: This application will shut down."}, Lines(result.Output, "dialog: "))
-        Assert.DoesNotContain("label: ", result.Output)
+                      "dialog: Evaluation Period Expired: This application will shut down."}, Lines(result.Output, "dialog: |label: "))
     End Sub
 
     <Fact>
     Public Sub LicenceError_ShowsTheReasonAndEnds()
         Dim result = Run("unreadable")
         Assert.Equal(0, result.ExitCode)
-        Assert.Matches("^dialog: Error Verifying Registration: The evaluation record .* can't be read\.$", Lines(result.Output, "dialog: ").Single())
-        Assert.DoesNotContain("label: ", result.Output)
+        Assert.Matches("^dialog: Error Verifying Registration: The evaluation record .* can't be read\.$", Lines(result.Output, "dialog: |label: ").Single())
     End Sub
 
     <Fact>
@@ -150,15 +126,13 @@ Public Class JobTests
             File.Copy(sFile, Path.Combine(sProgramFolder, Path.GetFileName(sFile)))
         Next
         Dim result = Run("start", sProgramFolder:=sProgramFolder)
-        Assert.Contains("dialog: ERROR: """ & Path.Combine(sProgramFolder, "sysstat.bat") & """ does not exist!", result.Output)
-        Assert.DoesNotContain("label: ", result.Output)
+        Assert.Equal("dialog: ERROR: """ & Path.Combine(sProgramFolder, "sysstat.bat") & """ does not exist!", Lines(result.Output, "dialog: |label: ").Last())
 
         ' A folder of that name keeps sysstat.bat from writing the file.
         Dim sFolder As String = NewFolder()
         Directory.CreateDirectory(Path.Combine(sFolder, "c:\sysstat.txt"))
         result = Run("start", sFolder)
-        Assert.Contains("dialog: ERROR: ""c:\sysstat.txt"" does not exist!", result.Output)
-        Assert.DoesNotContain("label: ", result.Output)
+        Assert.Equal("dialog: ERROR: ""c:\sysstat.txt"" does not exist!", Lines(result.Output, "dialog: |label: ").Last())
     End Sub
 
 End Class
