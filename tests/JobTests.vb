@@ -23,8 +23,9 @@ Public Class JobTests
         start.EnvironmentVariables("PATH") = Path.GetFullPath(Path.Combine(sBinFolder, "../../../../stubs")) & ":" & Environment.GetEnvironmentVariable("PATH")
         Using child As Process = Process.Start(start)
             Dim output = child.StandardOutput.ReadToEndAsync()
-            If Not child.WaitForExit(30000) Then child.Kill()
-            Assert.True(child.WaitForExit(5000) AndAlso output.Wait(5000), sScenario & " did not end")
+            Dim bEnded As Boolean = child.WaitForExit(30000)
+            If Not bEnded Then child.Kill()
+            Assert.True(bEnded, sScenario & " did not end: " & output.Result)
             Return (child.ExitCode, output.Result)
         End Using
     End Function
