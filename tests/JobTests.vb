@@ -18,15 +18,16 @@ Public Class JobTests
                                 Optional ByVal sProgramFolder As String = Nothing) As (ExitCode As Integer, Output As String)
         sFolder = If(sFolder, NewFolder())
         Dim start As New ProcessStartInfo("mono", """" & Path.Combine(If(sProgramFolder, sBinFolder), "WinUpTime.Tests.exe") & """ " & sScenario) With {
-            .UseShellExecute = False, .WorkingDirectory = sFolder, .RedirectStandardOutput = True}
+            .UseShellExecute = False, .WorkingDirectory = sFolder, .RedirectStandardOutput = True, .RedirectStandardError = True}
         start.EnvironmentVariables("HOME") = sFolder
         start.EnvironmentVariables("PATH") = Path.GetFullPath(Path.Combine(sBinFolder, "../../../../stubs")) & ":" & Environment.GetEnvironmentVariable("PATH")
         Using child As Process = Process.Start(start)
             Dim output = child.StandardOutput.ReadToEndAsync()
+            Dim errors = child.StandardError.ReadToEndAsync()
             Dim bEnded As Boolean = child.WaitForExit(30000)
             If Not bEnded Then child.Kill()
-            Assert.True(bEnded, sScenario & " did not end: " & output.Result)
-            Return (child.ExitCode, output.Result)
+            Assert.True(bEnded, sScenario & " did not end: " & output.Result & errors.Result)
+            Return (child.ExitCode, output.Result & errors.Result)
         End Using
     End Function
 
