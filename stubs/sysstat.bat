@@ -3,5 +3,5 @@
 # that Form1 reads as c:\sysstat.txt into the current folder, in that command's form, with this
 # machine's last start (now less /proc/uptime) on its fourth line.
 up=$(cut -d' ' -f1 /proc/uptime)
-since=$(date -d "@$(( $(date +%s) - ${up%.*} ))" '+%-m/%-d/%Y %-I:%M:%S %p')
+since=$(LC_ALL=C date -d "@$(( $(date +%s) - ${up%.*} ))" '+%-m/%-d/%Y %-I:%M:%S %p')
 printf 'Workstation Statistics for \\\\%s\r\n\r\n\r\nStatistics since %s\r\n' "$(uname -n)" "$since" > 'c:\sysstat.txt'
