@@ -84,7 +84,9 @@ Module Child
             Case "about"
                 ClickTrayItem(form, "&About")
             Case "browser"
+                ' Each page's browser ends before the next is opened, so they print in click order.
                 ClickTrayItem(form, "&Purchase...")
+                Wait(1000)
                 ClickTrayItem(form, "&Software Registration...")
                 Wait(1000)
             Case "register", "register-order"
