@@ -57,11 +57,11 @@ Public Class SentinelRegistration
     End Function
 
     ''' <summary>
-    ''' Days left are the trial days less the whole days since the start, from 0 to TrialDays;
-    ''' no run limit is set.
+    ''' Days left are the trial days less the whole days since the start, never below 0; no run
+    ''' limit is set.
     ''' </summary>
     Public Function CheckRegistration(ByRef msg As String) As Boolean
-        Dim iDaysLeft As Integer = Math.Min(TrialDays, Math.Max(0, TrialDays - (Date.Now - dStart).Days))
+        Dim iDaysLeft As Integer = Math.Max(0, TrialDays - (Date.Now - dStart).Days)
         DaysLeft = CStr(iDaysLeft)
         Expired = (iDaysLeft = 0)
         Return True
