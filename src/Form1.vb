@@ -323,6 +323,7 @@ Public Class Form1
         ' Single holds whole seconds exactly only up to 2^24 = 16,777,216 s, about 194 days.
         ' Beyond that, readings step by 2 s or more.
         Dim up_time_float As Single = system_up_time.NextValue()
+        system_up_time.Dispose()
 
         Return Timespan.FromSeconds(up_time_float)
     End Function

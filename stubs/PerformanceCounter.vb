@@ -1,6 +1,7 @@
 ' Stand-in for Windows' "System Up Time" performance counter, which Mono reads as 0: it reads the
 ' seconds since boot from /proc/uptime.
 Public Class PerformanceCounter
+    Inherits ComponentModel.Component
 
     Public Sub New(ByVal categoryName As String, ByVal counterName As String)
     End Sub
