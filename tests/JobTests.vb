@@ -121,6 +121,24 @@ Public Class JobTests
         Assert.Matches("^dialog: Error Verifying Registration: The evaluation record .* can't be read\.$", Lines(result.Output, "dialog: |label: ").Single())
     End Sub
 
+    ''' <summary>
+    ''' Mono names a second Mono process "mono-sgen", so a process of the program's name (a copy of
+    ''' sleep) stands for the first instance.
+    ''' </summary>
+    <Fact>
+    Public Sub OneInstance_ASecondStartEndsAtOnce()
+        Dim sFolder As String = NewFolder()
+        File.Copy("/bin/sleep", Path.Combine(sFolder, "WinUpTime.Tests"))
+        Dim first As Process = Process.Start(Path.Combine(sFolder, "WinUpTime.Tests"), "60")
+        Try
+            Dim result = Run("start", sFolder)
+            Assert.Equal(0, result.ExitCode)
+            Assert.Empty(Lines(result.Output, "dialog: |label: "))
+        Finally
+            first.Kill()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub MissingStatistics_EndsWithTheMissingFile()
         Dim sProgramFolder As String = NewFolder()
