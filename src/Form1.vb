@@ -291,7 +291,7 @@ Public Class Form1
 
 
         ' get the system up time
-        Dim up_time_dotnet As Timespan = GetSystemUpTime()
+        Dim up_time_dotnet As TimeSpan = GetSystemUpTime()
         ' Uses the TimeSpan parts, not the Total values, so hours stay 0-23 and minutes and
         ' seconds stay 0-59.
         sSysTimeUp = String.Format(sTime, up_time_dotnet.Days, up_time_dotnet.Hours, _
@@ -314,7 +314,7 @@ Public Class Form1
     End Sub
 
     ' get the system up time
-    Public Function GetSystemUpTime() As Timespan
+    Public Function GetSystemUpTime() As TimeSpan
         Dim system_up_time As PerformanceCounter
         system_up_time = New PerformanceCounter("System", "System Up Time")
 
@@ -325,7 +325,7 @@ Public Class Form1
         Dim up_time_float As Single = system_up_time.NextValue()
         system_up_time.Dispose()
 
-        Return Timespan.FromSeconds(up_time_float)
+        Return TimeSpan.FromSeconds(up_time_float)
     End Function
 
     ''' <summary>
@@ -334,7 +334,7 @@ Public Class Form1
     ''' </summary>
     Private Sub NotifyIcon1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseMove
         ' get the system up time
-        Dim up_time_dotnet As Timespan = GetSystemUpTime()
+        Dim up_time_dotnet As TimeSpan = GetSystemUpTime()
         sSysTimeUp = String.Format(sTime, up_time_dotnet.Days, up_time_dotnet.Hours, _
             up_time_dotnet.Minutes, up_time_dotnet.Seconds)
 
@@ -365,7 +365,7 @@ Public Class Form1
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' get the system up time
-        Dim up_time_dotnet As Timespan = GetSystemUpTime()
+        Dim up_time_dotnet As TimeSpan = GetSystemUpTime()
         sSysTimeUp = String.Format(sTime, up_time_dotnet.Days, up_time_dotnet.Hours, _
             up_time_dotnet.Minutes, up_time_dotnet.Seconds)
 
