@@ -440,10 +440,10 @@ Public Class Form1
                 .UnRegCaplabel = "Contact Information:"
                 .UnReglabel = "support@bluefintools.example" & vbNewLine & _
                     "http://www.bluefintools.example"
-                .DayssRemain = "Registered Version - No Expiration"
+                .DaysRemain = "Registered Version - No Expiration"
                 .RunsRemain = "Registered Version - No Expiration"
                 .RegistrationID = gobjAppSentinel.RegistrationID
-                .RegisterFLag = True
+                .RegisterFlag = True
             Else
                 .RegCaplabel = "If you have aready purchased this software:"
                 .UnRegCaplabel = "If you have not purchased this software:"
@@ -454,14 +454,14 @@ Public Class Form1
                 .UnReglabel = "If you have not purchased this software, you are licensed to use this" & _
                     " product for evaluation purposes only. This product will expire" & _
                     " as indicated below. "
-                .DayssRemain = "Evaluation Days Remaining: " & _
+                .DaysRemain = "Evaluation Days Remaining: " & _
                     gobjAppSentinel.DaysLeft
                 .RunsRemain = "Evaluation Runs Remaining: " & _
                     gobjAppSentinel.RunsLeft
-                .RegisterFLag = False
+                .RegisterFlag = False
             End If
             If gobjAppSentinel.RunsLeft <> "" Then
-                .DayssRemain = "Evaluation Days Left: Unlimited"
+                .DaysRemain = "Evaluation Days Left: Unlimited"
             End If
             If gobjAppSentinel.DaysLeft <> "" Then
                 .RunsRemain = "Evaluation Runs Left: Unlimited"
@@ -550,7 +550,7 @@ Public Class Form1
                 fRegister = cregExpired
                 With frmRegister
                     .ProgramName = "WinUpTime"
-                    .DayssRemain = "Raminging Days:  " & _
+                    .DaysRemain = "Raminging Days:  " & _
                         gobjAppSentinel.DaysLeft
                     If gobjAppSentinel.RunsLeft = "" Then
                         .RunsRemain = "Remaining Runs:  None"

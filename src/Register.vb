@@ -144,7 +144,7 @@ Partial Public Class Register
         'Adjust the UI
         Me.lblDaysRemain.Text = "Registered Version - No Expiration"
         ' These labels change just before the form closes, so they matter only to a caller that
-        ' reads DayssRemain or RunsRemain afterwards.
+        ' reads DaysRemain or RunsRemain afterwards.
         Me.lblRunsRemain.Text = "Registered Version - No Expiration"
 
         Call MsgBox("Thank you for registering!", _
@@ -209,7 +209,7 @@ Partial Public Class Register
     ''' The getter returns the label text untrimmed, including the text set after a successful
     ''' registration.
     ''' </summary>
-    Public Property DayssRemain() As String
+    Public Property DaysRemain() As String
         Get
             Return Me.lblDaysRemain.Text
         End Get
@@ -273,7 +273,7 @@ Partial Public Class Register
     ''' Load reads this flag to choose the title and button visibility, so set it before the form is
     ''' shown.
     ''' </summary>
-    Public WriteOnly Property RegisterFLag() As Boolean
+    Public WriteOnly Property RegisterFlag() As Boolean
         Set(ByVal Value As Boolean)
             bRegisterFlag = Value
         End Set
