@@ -143,11 +143,11 @@ Public Class Form1
 
         ContextMenu1.MenuItems.Clear()
 
-        Dim mnuItem1 As New MenuItem
-        mnuItem1.Text = "&About"
-        ContextMenu1.MenuItems.Add(mnuItem1)
+        Dim mnuItemAbout As New MenuItem
+        mnuItemAbout.Text = "&About"
+        ContextMenu1.MenuItems.Add(mnuItemAbout)
 
-        AddHandler mnuItem1.Click, AddressOf mnuItemAbout_OnClick
+        AddHandler mnuItemAbout.Click, AddressOf mnuItemAbout_OnClick
 
         mnuItemSeparator = New MenuItem
         mnuItemSeparator.Text = "-"
@@ -171,9 +171,9 @@ Public Class Form1
 
         AddHandler mnuItemSoftReg.Click, AddressOf mnuItemSoftwareRegister_OnClick
 
-        Dim mnuItem2 As New MenuItem
-        mnuItem2.Text = "-"
-        ContextMenu1.MenuItems.Add(mnuItem2)
+        Dim mnuItemSeparator2 As New MenuItem
+        mnuItemSeparator2.Text = "-"
+        ContextMenu1.MenuItems.Add(mnuItemSeparator2)
 
         mnuItemShowMsg = New MenuItem
         mnuItemShowMsg.Text = "More Info"
