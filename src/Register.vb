@@ -165,7 +165,7 @@ Partial Public Class Register
 
         ' If ProductURL was never set, this line of the message is empty.
         sMsg = "The registered version can be purchased from:" & ControlChars.NewLine & _
-               "" & Me.sProductURL & ControlChars.NewLine & ControlChars.NewLine & _
+               Me.sProductURL & ControlChars.NewLine & ControlChars.NewLine & _
                "You will be sent a Registration ID to permanently" & ControlChars.NewLine & _
                "activate your software and remove the nag screen." & ControlChars.NewLine & _
                ControlChars.NewLine & _
